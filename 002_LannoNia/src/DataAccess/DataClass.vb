@@ -144,7 +144,7 @@ Public Class DataClass
     ''' </summary>
     <Description("Returns a specific datatable")> Public Function GetDataTable(ByVal SQLStatement As String, ByVal ConnectionString As String, ByVal ConnectionType As ConnectionType, ByVal intTable As Integer) As DataTable
         Try
-            Dim OLEDB_Connection As New OleDb.OleDbConnection
+            Dim OLEDB_Connection As OleDb.OleDbConnection
             Dim OLEDB_DataAdapter As New OleDb.OleDbDataAdapter
             Dim OLEDB_DataSet As New DataSet
             Dim OLEDB_DataTable As New DataTable
@@ -193,7 +193,7 @@ Public Class DataClass
     ''' </summary>
     <Description("Returns the first datatable (datatable 0)")> Public Function GetDataTable(ByVal SQLStatement As String, ByVal ConnectionString As String, ByVal ConnectionType As ConnectionType) As DataTable
         Try
-            Dim OLEDB_Connection As New OleDb.OleDbConnection
+            Dim OLEDB_Connection As OleDb.OleDbConnection
             Dim OLEDB_DataAdapter As New OleDb.OleDbDataAdapter
             Dim OLEDB_DataSet As New DataSet
             Dim OLEDB_DataTable As New DataTable
