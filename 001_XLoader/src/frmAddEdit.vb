@@ -58,9 +58,9 @@ Public Class frmAddEdit
             Dim dData As New DataClass
             Dim dbTable As New DataTable
             If game = "ET" Then
-                dbTable = dData.GetDataTable("Select * from servers where name='" & Trim(strname) & "'", xConn, DataClass.ConnectionType.SQL, 0)
+                dbTable = dData.GetDataTable("Select * from servers where name='" & Trim(strname) & "'", xConn, DataClass.ConnectionType.SQLDB, 0)
             Else
-                dbTable = dData.GetDataTable("Select * from wservers where name='" & Trim(strname) & "'", xConn, DataClass.ConnectionType.SQL, 0)
+                dbTable = dData.GetDataTable("Select * from wservers where name='" & Trim(strname) & "'", xConn, DataClass.ConnectionType.SQLDB, 0)
             End If
 
             If dbTable.Rows.Count > 0 Then
@@ -96,12 +96,12 @@ Public Class frmAddEdit
                     Case "ET"
                         strSQL = "Insert into servers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strT) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
                         Dim d As New DataClass
-                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQL, CommandType.Text)
+                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                     Case "WOLF"
                         strSQL = "Insert into wservers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strT) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
                         Dim d As New DataClass
-                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQL, CommandType.Text)
+                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                 End Select
             Else
@@ -109,12 +109,12 @@ Public Class frmAddEdit
                     Case "ET"
                         strSQL = "update servers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strT) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
                         Dim d As New DataClass
-                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQL, CommandType.Text)
+                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                     Case "WOLF"
                         strSQL = "update wservers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strT) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
                         Dim d As New DataClass
-                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQL, CommandType.Text)
+                        d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                 End Select
             End If
@@ -134,13 +134,13 @@ Public Class frmAddEdit
 
         Try
             If wintype = 0 Then
-                game = GetSetting(Application.ProductName, "Settings", "Game", "ET")
+                game = GetSetting(Application.ProductName, "Settings", "GAME", "ET")
                 Select Case game
                     Case "ET"
                         Me.Text = "Edit Server"
                         Dim dData As New DataClass()
                         Dim dbTable As DataTable
-                        dbTable = dData.GetDataTable("select * from servers where name='" & FixString(strServer) & "'", xConn, DataClass.ConnectionType.SQL, 0)
+                        dbTable = dData.GetDataTable("select * from servers where name='" & FixString(strServer) & "'", xConn, DataClass.ConnectionType.SQLDB, 0)
                         If Not IsDBNull(dbTable.Rows(0).Item("NAME")) Then
                             txtname.Text = UnFixString(CType(dbTable.Rows(0).Item("NAME"), String))
                         End If
@@ -183,7 +183,7 @@ Public Class frmAddEdit
                         Me.Text = "Edit Server"
                         Dim wData As New DataClass
                         Dim dbTable As DataTable
-                        dbTable = wData.GetDataTable("select * from wservers where name='" & FixString(strServer) & "'", xConn, DataClass.ConnectionType.SQL, 0)
+                        dbTable = wData.GetDataTable("select * from wservers where name='" & FixString(strServer) & "'", xConn, DataClass.ConnectionType.SQLDB, 0)
                         If Not IsDBNull(dbTable.Rows(0).Item("NAME")) Then
                             txtname.Text = UnFixString(dbTable.Rows(0).Item("NAME"))
                         End If
