@@ -103,9 +103,9 @@ Public Class SendMail
     <Description("Send Email")> Public Function SendEmail(ByVal ToAddress As String, ByVal FromAddress As String, ByVal Subject As String, ByVal Message As String, ByVal MessagePriority As Web.Mail.MailPriority, ByVal MessageFormat As Web.Mail.MailFormat, ByVal ReboundServer As String) As Boolean
         Try
 
-            'Default to HTML format
+            'Use the caller's message format
             Dim MyMessageFormat As MailFormat
-            MyMessageFormat = MailFormat.Html
+            MyMessageFormat = MessageFormat
 
             'Create our mail message object and attempt to send the mail
             Dim MM As New Web.Mail.MailMessage
@@ -142,9 +142,9 @@ Public Class SendMail
             'Define our variables
             Dim Counter As Integer
 
-            'Set a default message format
+            'Use the caller's message format
             Dim MyMessageFormat As MailFormat
-            MyMessageFormat = MailFormat.Html
+            MyMessageFormat = MessageFormat
 
             'Create our mail message object and attempt to send the mail
             Dim MM As New Web.Mail.MailMessage
