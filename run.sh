@@ -63,13 +63,13 @@ case "${1:-}" in
     HOME=$work/home TMPDIR=$work/tmp timeout 1200 dotnet test Backend.slnx --no-build
     ;;
   xloader)
-    dotnet build -v q --nologo 001_XLoader/src/XLoader.vbproj
-    dotnet build -v q --nologo stubs/SqlServer/SqlServer.vbproj
+    dotnet build -v q --nologo -clp:ErrorsOnly 001_XLoader/src/XLoader.vbproj
+    dotnet build -v q --nologo -clp:ErrorsOnly stubs/SqlServer/SqlServer.vbproj
     start_xvfb; start_sqlserver stubs/SqlServer/xloader.db
     (cd 001_XLoader/src/bin/Debug/net48 && mono XLoader.exe)
     ;;
   example)
-    dotnet build -v q --nologo 002_LannoNia/example/Example.vbproj
+    dotnet build -v q --nologo -clp:ErrorsOnly 002_LannoNia/example/Example.vbproj
     start_mariadb; start_smtp
     (cd 002_LannoNia/example/bin/Debug/net48 && mono Example.exe)
     echo "Mail received:"; cat "$LANNONIA_MAILDIR"/new/*

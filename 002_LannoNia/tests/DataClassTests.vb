@@ -37,7 +37,7 @@ Public Class DataClassTests
     End Sub
 
     <Fact>
-    Public Sub GetDataTableAndGetDataSet_ReturnTheBatchsResultSets()
+    Public Sub GetDataTableAndGetDataSet_ReturnTheResultSetsOfABatch()
         Const batch As String = "SELECT 1 AS first; SELECT 'two' AS second"
 
         Assert.Equal(1, data.GetDataTable(batch, SqlServer, DataClass.ConnectionType.SQLDB).Rows(0)("first"))

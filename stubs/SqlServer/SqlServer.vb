@@ -52,7 +52,8 @@ Module SqlServer
                 End Select
                 message = ReadMessage(stream, type)
             Loop
-        Catch ex As IOException
+        Catch ex As Exception
+            ' A client that goes away, or a message that can't be read, ends only its own session.
         Finally
             client.Close()
         End Try
@@ -156,7 +157,7 @@ Module SqlServer
                         End If
                     End Using
                 End Using
-            Catch ex As SqliteException
+            Catch ex As Exception
                 w.Write(ErrorToken(ex.Message))
                 w.Write(DoneToken(&H2, 0))
             End Try
