@@ -30,10 +30,9 @@ start_xvfb() {
   fi
 }
 start_sqlserver() { # <database file>
-  if ! port_open 1433; then
-    mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$1" 001_XLoader/src/schema.sql >"$work/sqlserver.log" 2>&1 & pids+=($!)
-    wait_for "The SQL Server stand-in" port_open 1433
-  fi
+  if port_open 1433; then echo "Port 1433 is in use: stop the SQL Server stand-in that runs there." >&2; return 1; fi
+  mono stubs/SqlServer/bin/Debug/net48/SqlServer.exe "$1" 001_XLoader/src/schema.sql >"$work/sqlserver.log" 2>&1 & pids+=($!)
+  wait_for "The SQL Server stand-in" port_open 1433
 }
 start_mariadb() { # database lannonia, user lannonia, on 127.0.0.1:3306
   mariadb-install-db --no-defaults --datadir="$work/mariadb" --user="$(id -un)" >"$work/mariadb.log" 2>&1
@@ -65,7 +64,7 @@ case "${1:-}" in
   xloader)
     dotnet build -v q --nologo -clp:ErrorsOnly 001_XLoader/src/XLoader.vbproj
     dotnet build -v q --nologo -clp:ErrorsOnly stubs/SqlServer/SqlServer.vbproj
-    start_xvfb; start_sqlserver stubs/SqlServer/xloader.db
+    start_xvfb; port_open 1433 || start_sqlserver stubs/SqlServer/xloader.db
     (cd 001_XLoader/src/bin/Debug/net48 && mono XLoader.exe)
     ;;
   example)
