@@ -143,13 +143,15 @@ Public Class XLoaderTests
                        Click(main, "cmdNew")
                        Click(main, "cmdNew")
                        Click(main, "cmdNew")
+                       Click(main, "cmdNew")
                    End Sub),
               Server("Alpha", "10.0.0.1"),
               Server("Alpha", "10.0.0.2"), Box("OK", messages), Answer("frmAddEdit", refused),
+              Server("ALPHA", "10.0.0.2"), Box("OK", messages), Answer("frmAddEdit", refused),
               Server("", "10.0.0.3"), Box("OK", messages), Answer("frmAddEdit", refused),
               Server("Bravo", "server.example"), Box("OK", messages), Answer("frmAddEdit", refused))
 
-        Assert.Equal({"That server exists!", "Name is required", "The ip you provided does not seem to be an ip. Please enter in a valid ip"}, messages)
+        Assert.Equal({"That server exists!", "That server exists!", "Name is required", "The ip you provided does not seem to be an ip. Please enter in a valid ip"}, messages)
         Assert.Equal({"Alpha|10.0.0.1|260"}, Rows("servers"))
     End Sub
 

@@ -12,6 +12,7 @@ Module SqlServer
 
     Sub Main(ByVal args() As String)
         Dim isNew As Boolean = Not File.Exists(args(0))
+        SqliteFunction.RegisterFunction(GetType(IgnoreCase))
         Db = New SqliteConnection("Data Source=" & args(0))
         Db.Open()
         If isNew AndAlso args.Length > 1 Then
@@ -264,3 +265,13 @@ Module SqlServer
         Return result
     End Function
 End Module
+
+' Text compares ignoring case, as the announced collation SQL_Latin1_General_CP1_CI_AS does.
+<SqliteFunction(Name:="BINARY", FuncType:=FunctionType.Collation)>
+Public Class IgnoreCase
+    Inherits SqliteFunction
+
+    Public Overrides Function Compare(ByVal x As String, ByVal y As String) As Integer
+        Return String.Compare(x, y, StringComparison.OrdinalIgnoreCase)
+    End Function
+End Class
