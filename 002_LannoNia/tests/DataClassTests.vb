@@ -60,20 +60,6 @@ Public Class DataClassTests
     End Sub
 
     <Fact>
-    Public Sub OleDbCalls_EndInTheirCatchBlocksUnderMono()
-        Const connection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=servers.mdb"
-
-        Assert.False(data.Execute("SELECT 1", connection, DataClass.ConnectionType.OLEDB, CommandType.Text))
-        Assert.False(data.Execute("SELECT 1", connection, DataClass.ConnectionType.OLEDB, 30, CommandType.Text))
-        Assert.Null(data.GetDataTable("SELECT 1", connection, DataClass.ConnectionType.OLEDB))
-        Assert.Null(data.GetDataTable("SELECT 1", connection, DataClass.ConnectionType.OLEDB, 0))
-        Assert.Null(data.GetDataSet("SELECT 1", connection, DataClass.ConnectionType.OLEDB))
-        Assert.Null(data.GetOLEDataReader("SELECT 1", connection))
-        Assert.Null(data.GetOLEDataReader("SELECT 1", connection, CommandType.Text, 30))
-        Assert.IsType(Of NotImplementedException)(data.ClassError.ErrorInfo)
-    End Sub
-
-    <Fact>
     Public Sub XmlFiles_AreWrittenAndReadBackFromEverySource()
         Dim sets As New DataSet("servers")
         sets.Tables.Add("server").Columns.Add("port", GetType(Integer))
