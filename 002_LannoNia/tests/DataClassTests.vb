@@ -105,4 +105,22 @@ Public Class DataClassTests
         Assert.False(data.WriteXMLFromDataset(Path.GetTempFileName(), Nothing))
         Assert.IsType(Of NullReferenceException)(data.ClassError.ErrorInfo)
     End Sub
+
+    <Fact>
+    Public Sub Failures_ReleaseTheirConnections()
+        ' A pool of one: a failed call that kept its connection would leave the next call waiting
+        ' for the pool, and failing with a timeout instead of the server's error.
+        Dim onePooled As String = SqlServer & ";Max Pool Size=1;Connect Timeout=3"
+        Dim calls As New List(Of Func(Of Object)) From {
+            Function() data.Execute("INSERT INTO missing VALUES (1)", onePooled, DataClass.ConnectionType.SQLDB, CommandType.Text),
+            Function() data.Execute("INSERT INTO missing VALUES (1)", onePooled, DataClass.ConnectionType.SQLDB, 30, CommandType.Text),
+            Function() data.GetSQLDataReader("SELECT * FROM missing", onePooled),
+            Function() data.GetSQLDataReader("SELECT * FROM missing", onePooled, CommandType.Text, 30),
+            Function() data.Execute("INSERT INTO missing VALUES (1)", onePooled, DataClass.ConnectionType.SQLDB, CommandType.Text)}
+
+        For Each failingCall As Func(Of Object) In calls
+            Assert.Contains(failingCall(), New Object() {False, Nothing})
+            Assert.Contains("no such table: missing", data.ClassError.ErrorInfo.Message)
+        Next
+    End Sub
 End Class

@@ -17,13 +17,13 @@ Public Class ErrorReportTests
     End Sub
 
     <Fact>
-    Public Sub EventLog_EntriesCanBeReadBack()
+    Public Sub EventLog_EntriesCanBeReadBackFromTheNamedLog()
         Dim source As String = "LannoNia test " & Guid.NewGuid().ToString("N")
 
-        Assert.True(report.WriteToEventLog(source, "Application", ".", thrownError, EventLogEntryType.Error, 7))
-        Assert.True(report.WriteToEventLogNoStack(source, "Application", ".", thrownError, EventLogEntryType.Warning, 8))
+        Assert.True(report.WriteToEventLog(source, "LannoNia", ".", thrownError, EventLogEntryType.Error, 7))
+        Assert.True(report.WriteToEventLogNoStack(source, "LannoNia", ".", thrownError, EventLogEntryType.Warning, 8))
 
-        Dim entries As List(Of EventLogEntry) = New EventLog("Application").Entries.Cast(Of EventLogEntry)().Where(Function(entry) entry.Source = source).ToList()
+        Dim entries As List(Of EventLogEntry) = New EventLog("LannoNia").Entries.Cast(Of EventLogEntry)().Where(Function(entry) entry.Source = source).ToList()
         Assert.Equal(2, entries.Count)
         Assert.StartsWith("Error Message: Access denied" & ControlChars.Cr & "Stack Trace: ", entries(0).Message)
         Assert.Equal(EventLogEntryType.Error, entries(0).EntryType)

@@ -27,10 +27,11 @@ Public Class SendMailTests
         Dim file As String = Path.Combine(Path.GetTempPath(), "servers-" & id & ".txt")
         IO.File.WriteAllText(file, "ET 27960")
 
-        Assert.True(mail.SendEmail("to@localhost", "from@localhost", "attached " & id, "see attached", {New MailAttachment(file)}, MailPriority.High, MailFormat.Html, Smtp))
+        Assert.True(mail.SendEmail("to@localhost", "from@localhost", "attached " & id, "see attached", {New MailAttachment(file)}, MailPriority.High, MailFormat.Text, Smtp))
 
         Dim message As String = Received("attached " & id)
         Assert.Contains("Importance: high", message)
+        Assert.DoesNotContain("text/html", message)
         Assert.Contains("see attached", message)
         Assert.Contains("filename=""servers-" & id & ".txt""", message)
         Assert.Contains(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("ET 27960")), message)

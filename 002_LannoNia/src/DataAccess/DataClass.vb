@@ -60,23 +60,32 @@ Public Class DataClass
                     OLEDB_Command.CommandTimeout = 60
                     ' ExecuteNonQuery needs an open connection, so Open must come before it.
                     OLEDB_Connection.Open()
-                    OLEDB_Command.ExecuteNonQuery()
-                    OLEDB_Connection.Close()
+                    Try
+                        OLEDB_Command.ExecuteNonQuery()
+                    Finally
+                        OLEDB_Connection.Close()
+                    End Try
                 Case ConnectionType.ODBC
                     ODBC_Connection = New Odbc.OdbcConnection(ConnString)
                     ODBC_Command = New Odbc.OdbcCommand(SQLStatement, ODBC_Connection)
                     ODBC_Command.CommandType = cmdType
                     ODBC_Command.CommandTimeout = 60
                     ODBC_Connection.Open()
-                    ODBC_Command.ExecuteNonQuery()
-                    ODBC_Connection.Close()
+                    Try
+                        ODBC_Command.ExecuteNonQuery()
+                    Finally
+                        ODBC_Connection.Close()
+                    End Try
                 Case Else
                     SQLDB_Connection = New SqlClient.SqlConnection(ConnString)
                     SQLDB_Command = New SqlClient.SqlCommand(SQLStatement, SQLDB_Connection)
                     SQLDB_Command.CommandType = cmdType
                     SQLDB_Connection.Open()
-                    SQLDB_Command.ExecuteNonQuery()
-                    SQLDB_Connection.Close()
+                    Try
+                        SQLDB_Command.ExecuteNonQuery()
+                    Finally
+                        SQLDB_Connection.Close()
+                    End Try
             End Select
             Return True
         Catch ex As Exception
@@ -110,24 +119,33 @@ Public Class DataClass
                     OLEDB_Command.CommandType = cmdType
                     OLEDB_Command.CommandTimeout = TimeOut
                     OLEDB_Connection.Open()
-                    OLEDB_Command.ExecuteNonQuery()
-                    OLEDB_Connection.Close()
+                    Try
+                        OLEDB_Command.ExecuteNonQuery()
+                    Finally
+                        OLEDB_Connection.Close()
+                    End Try
                 Case ConnectionType.ODBC
                     ODBC_Connection = New Odbc.OdbcConnection(ConnectionString)
                     ODBC_Command = New Odbc.OdbcCommand(SQLStatement, ODBC_Connection)
                     ODBC_Command.CommandType = cmdType
                     ODBC_Command.CommandTimeout = TimeOut
                     ODBC_Connection.Open()
-                    ODBC_Command.ExecuteNonQuery()
-                    ODBC_Connection.Close()
+                    Try
+                        ODBC_Command.ExecuteNonQuery()
+                    Finally
+                        ODBC_Connection.Close()
+                    End Try
                 Case Else
                     SQLDB_Connection = New SqlClient.SqlConnection(ConnectionString)
                     SQLDB_Command = New SqlClient.SqlCommand(SQLStatement, SQLDB_Connection)
                     SQLDB_Command.CommandType = cmdType
                     SQLDB_Command.CommandTimeout = TimeOut
                     SQLDB_Connection.Open()
-                    SQLDB_Command.ExecuteNonQuery()
-                    SQLDB_Connection.Close()
+                    Try
+                        SQLDB_Command.ExecuteNonQuery()
+                    Finally
+                        SQLDB_Connection.Close()
+                    End Try
             End Select
             Return True
         Catch ex As Exception
@@ -289,8 +307,13 @@ Public Class DataClass
             OLEDB_Connection.Open()
             ' CommandBehavior.CloseConnection ties the connection to the reader. The caller owns
             ' the returned reader, and closing or disposing it is what closes the connection. This
-            ' method never closes it.
-            OLEDB_DataReader = OLEDB_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            ' method closes it only when ExecuteReader fails.
+            Try
+                OLEDB_DataReader = OLEDB_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                OLEDB_Connection.Close()
+                Throw
+            End Try
             Return OLEDB_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex
@@ -314,7 +337,12 @@ Public Class DataClass
             OLEDB_Connection.Open()
             ' As above, the reader owns the open connection and the caller must close the reader
             ' to release it.
-            OLEDB_DataReader = OLEDB_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                OLEDB_DataReader = OLEDB_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                OLEDB_Connection.Close()
+                Throw
+            End Try
             Return OLEDB_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex
@@ -338,7 +366,12 @@ Public Class DataClass
             ODBC_Connection.Open()
             ' The reader owns the connection here too, so closing the returned reader also closes
             ' the ODBC connection.
-            ODBC_DataReader = ODBC_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                ODBC_DataReader = ODBC_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                ODBC_Connection.Close()
+                Throw
+            End Try
             Return ODBC_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex
@@ -359,7 +392,12 @@ Public Class DataClass
             ODBC_Command.CommandType = cmdType
             ODBC_Command.CommandTimeout = Timeout
             ODBC_Connection.Open()
-            ODBC_DataReader = ODBC_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                ODBC_DataReader = ODBC_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                ODBC_Connection.Close()
+                Throw
+            End Try
             Return ODBC_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex
@@ -381,8 +419,14 @@ Public Class DataClass
             SQL_Command.CommandType = CommandType.Text
             SQL_Command.CommandTimeout = 60
             SQL_Connection.Open()
-            ' Closing the returned SqlDataReader is the only step that closes this connection.
-            SQL_DataReader = SQL_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            ' Once ExecuteReader succeeds, closing the returned SqlDataReader is the only step that
+            ' closes this connection.
+            Try
+                SQL_DataReader = SQL_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                SQL_Connection.Close()
+                Throw
+            End Try
             Return SQL_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex
@@ -403,7 +447,12 @@ Public Class DataClass
             SQL_Command.CommandType = cmdType
             SQL_Command.CommandTimeout = Timeout
             SQL_Connection.Open()
-            SQL_DataReader = SQL_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                SQL_DataReader = SQL_Command.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                SQL_Connection.Close()
+                Throw
+            End Try
             Return SQL_DataReader
         Catch ex As Exception
             ErrReport.ErrorInfo = ex

@@ -67,18 +67,20 @@ Public Class ErrorReport
             Dim FS As New System.IO.FileStream(Path, LogMode, LogAccess, LogSharing)
             Dim SW As New StreamWriter(CType(FS, Stream))
 
-            'Write to the log
-            Dim CurrentTime As DateTime = DateTime.UtcNow
+            Try
+                'Write to the log
+                Dim CurrentTime As DateTime = DateTime.UtcNow
 
-            'Check to see if there is error information
-            If ErrorThrown.ErrorInfo.StackTrace Is Nothing Then
-                SW.WriteLine(CurrentTime.ToShortDateString + " " + CurrentTime.ToShortTimeString + " " + "Error:" + ErrorThrown.ErrorInfo.Message)
-            Else
-                SW.WriteLine(CurrentTime.ToShortDateString + " " + CurrentTime.ToShortTimeString + " " + "Error: " + ErrorThrown.ErrorInfo.Message + " " + "Stack:" + ErrorThrown.ErrorInfo.StackTrace)
-            End If
-
-            'Close the writer
-            SW.Close()
+                'Check to see if there is error information
+                If ErrorThrown.ErrorInfo.StackTrace Is Nothing Then
+                    SW.WriteLine(CurrentTime.ToShortDateString + " " + CurrentTime.ToShortTimeString + " " + "Error:" + ErrorThrown.ErrorInfo.Message)
+                Else
+                    SW.WriteLine(CurrentTime.ToShortDateString + " " + CurrentTime.ToShortTimeString + " " + "Error: " + ErrorThrown.ErrorInfo.Message + " " + "Stack:" + ErrorThrown.ErrorInfo.StackTrace)
+                End If
+            Finally
+                'Close the writer
+                SW.Close()
+            End Try
 
             'return success
             Return True
@@ -110,7 +112,8 @@ Public Class ErrorReport
             Dim Log As New EventLog(LogName, LogMachine)
 
             'Write to the log
-            EventLog.WriteEntry(ApplicationName, ErrString, Type, EventID)
+            Log.Source = ApplicationName
+            Log.WriteEntry(ErrString, Type, EventID)
 
             'Tidy up
             ErrString = Nothing
@@ -140,7 +143,8 @@ Public Class ErrorReport
             Dim Log As New EventLog(LogName, LogMachine)
 
             'Write to the log
-            EventLog.WriteEntry(ApplicationName, ErrString, Type, EventID)
+            Log.Source = ApplicationName
+            Log.WriteEntry(ErrString, Type, EventID)
 
             'Tidy up
             ErrString = Nothing
@@ -463,80 +467,84 @@ Public Class ErrorReport
                 'Open the file writer
                 Dim XTW As New Xml.XmlTextWriter(FilePathName, Nothing)
 
-                'Write our Log to the Passed in file
-                XTW.Formatting = Formatting.Indented
-                ' True writes standalone="yes" in the XML declaration.
-                XTW.WriteStartDocument(True)
+                Try
+                    'Write our Log to the Passed in file
+                    XTW.Formatting = Formatting.Indented
+                    ' True writes standalone="yes" in the XML declaration.
+                    XTW.WriteStartDocument(True)
 
-                'Write a comment
-                XTW.WriteComment("Log Entry file")
-                ' The element names written here must match the strings ReadXML looks for exactly.
-                ' Otherwise appended files lose their earlier entries.
-                XTW.WriteStartElement("ERRORLOG")
+                    'Write a comment
+                    XTW.WriteComment("Log Entry file")
+                    ' The element names written here must match the strings ReadXML looks for exactly.
+                    ' Otherwise appended files lose their earlier entries.
+                    XTW.WriteStartElement("ERRORLOG")
 
-                'Check if we have al log
-                If LargeLogEntry IsNot Nothing Then
-                    'Write all of the items back out
-                    Dim Counter As Integer
-                    For Counter = 0 To LargeLogEntry.Length - 1
-                        XTW.WriteStartElement("LOGENTRY", Nothing)
-                        XTW.WriteElementString("ERRORDATETIME", LargeLogEntry(Counter).ErrorDateTime)
-                        XTW.WriteElementString("ERRORSEVERITY", LargeLogEntry(Counter).ErrorSevirity.ToString)
-                        XTW.WriteElementString("ERRORMESSAGE", LargeLogEntry(Counter).ErrorMessage)
-                        XTW.WriteElementString("ERRORSTACK", LargeLogEntry(Counter).ErrorStack)
-                        XTW.WriteEndElement()
-                    Next
-                End If
+                    'Check if we have al log
+                    If LargeLogEntry IsNot Nothing Then
+                        'Write all of the items back out
+                        Dim Counter As Integer
+                        For Counter = 0 To LargeLogEntry.Length - 1
+                            XTW.WriteStartElement("LOGENTRY", Nothing)
+                            XTW.WriteElementString("ERRORDATETIME", LargeLogEntry(Counter).ErrorDateTime)
+                            XTW.WriteElementString("ERRORSEVERITY", LargeLogEntry(Counter).ErrorSevirity.ToString)
+                            XTW.WriteElementString("ERRORMESSAGE", LargeLogEntry(Counter).ErrorMessage)
+                            XTW.WriteElementString("ERRORSTACK", LargeLogEntry(Counter).ErrorStack)
+                            XTW.WriteEndElement()
+                        Next
+                    End If
 
-                'Add our new elements
-                XTW.WriteStartElement("LOGENTRY", Nothing)
-                ' The time text comes from CStr and depends on the culture. ReadXML keeps it as a
-                ' string, so it reads back unchanged.
-                XTW.WriteElementString("ERRORDATETIME", CStr(DateTime.UtcNow))
-                XTW.WriteElementString("ERRORSEVERITY", ErrSevirity.ToString)
-                XTW.WriteElementString("ERRORMESSAGE", ErrorThrown.ErrorInfo.Message)
-                XTW.WriteElementString("ERRORSTACK", ErrorThrown.ErrorInfo.StackTrace)
-                XTW.WriteEndElement()
-                ' The first call closes the new LOGENTRY, and the second closes the ERRORLOG root.
-                XTW.WriteEndElement()
-
-                'Cleanup
-                XTW.Flush()
-                XTW.Close()
+                    'Add our new elements
+                    XTW.WriteStartElement("LOGENTRY", Nothing)
+                    ' The time text comes from CStr and depends on the culture. ReadXML keeps it as a
+                    ' string, so it reads back unchanged.
+                    XTW.WriteElementString("ERRORDATETIME", CStr(DateTime.UtcNow))
+                    XTW.WriteElementString("ERRORSEVERITY", ErrSevirity.ToString)
+                    XTW.WriteElementString("ERRORMESSAGE", ErrorThrown.ErrorInfo.Message)
+                    XTW.WriteElementString("ERRORSTACK", ErrorThrown.ErrorInfo.StackTrace)
+                    XTW.WriteEndElement()
+                    ' The first call closes the new LOGENTRY, and the second closes the ERRORLOG root.
+                    XTW.WriteEndElement()
+                Finally
+                    'Cleanup
+                    XTW.Flush()
+                    XTW.Close()
+                End Try
             Else
                 'Open the file writer
                 Dim XTW As New Xml.XmlTextWriter(FilePathName, Nothing)
 
-                'Write our Log to the Passed in file
-                XTW.Formatting = Formatting.Indented
-                ' Same layout as the append branch, but the file holds only this one entry.
-                XTW.WriteStartDocument(True)
+                Try
+                    'Write our Log to the Passed in file
+                    XTW.Formatting = Formatting.Indented
+                    ' Same layout as the append branch, but the file holds only this one entry.
+                    XTW.WriteStartDocument(True)
 
-                'Write a comment
-                XTW.WriteComment("Log Entry file")
-                XTW.WriteStartElement("ERRORLOG")
+                    'Write a comment
+                    XTW.WriteComment("Log Entry file")
+                    XTW.WriteStartElement("ERRORLOG")
 
-                'Add our new elements
-                XTW.WriteStartElement("LOGENTRY", Nothing)
-                XTW.WriteElementString("ERRORDATETIME", CStr(DateTime.UtcNow))
-                XTW.WriteElementString("ERRORSEVERITY", ErrSevirity.ToString)
-                XTW.WriteElementString("ERRORMESSAGE", ErrorThrown.ErrorInfo.Message)
+                    'Add our new elements
+                    XTW.WriteStartElement("LOGENTRY", Nothing)
+                    XTW.WriteElementString("ERRORDATETIME", CStr(DateTime.UtcNow))
+                    XTW.WriteElementString("ERRORSEVERITY", ErrSevirity.ToString)
+                    XTW.WriteElementString("ERRORMESSAGE", ErrorThrown.ErrorInfo.Message)
 
-                ' An exception that was never thrown has no stack trace, so an empty ERRORSTACK
-                ' element keeps every entry's shape the same.
-                If ErrorThrown.ErrorInfo.StackTrace IsNot Nothing Then
-                    XTW.WriteElementString("ERRORSTACK", ErrorThrown.ErrorInfo.StackTrace)
-                Else
-                    XTW.WriteElementString("ERRORSTACK", "")
-                End If
+                    ' An exception that was never thrown has no stack trace, so an empty ERRORSTACK
+                    ' element keeps every entry's shape the same.
+                    If ErrorThrown.ErrorInfo.StackTrace IsNot Nothing Then
+                        XTW.WriteElementString("ERRORSTACK", ErrorThrown.ErrorInfo.StackTrace)
+                    Else
+                        XTW.WriteElementString("ERRORSTACK", "")
+                    End If
 
-                ' The first call closes LOGENTRY, and the second closes the ERRORLOG root.
-                XTW.WriteEndElement()
-                XTW.WriteEndElement()
-
-                'Cleanup
-                XTW.Flush()
-                XTW.Close()
+                    ' The first call closes LOGENTRY, and the second closes the ERRORLOG root.
+                    XTW.WriteEndElement()
+                    XTW.WriteEndElement()
+                Finally
+                    'Cleanup
+                    XTW.Flush()
+                    XTW.Close()
+                End Try
             End If
 
             'Return success
