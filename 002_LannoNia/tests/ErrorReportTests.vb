@@ -97,6 +97,7 @@ Public Class ErrorReportTests
         Assert.IsType(Of ArgumentException)(report.ClassError.ErrorInfo)
         Assert.False(report.WriteToEventLog("LannoNia test", "Application", ".", noError, EventLogEntryType.Error, 1))
         Assert.False(report.WriteToXML(Path.GetTempFileName(), noError, False, ErrorReport.ErrorSeverity.Information))
+        Assert.False(report.SendEmail("Not mailed", thrownError, "to@localhost", "from@localhost", "lost", MailPriority.Normal, MailFormat.Html, "127.0.0.2"))
         Assert.Equal(DialogResult.None, report.ErrorBox("Save failed", noError))
         Assert.IsType(Of NullReferenceException)(report.ClassError.ErrorInfo)
     End Sub

@@ -217,7 +217,7 @@ Public Class ErrorReport
             EmailMessage += "<p /> <strong>Additional Information</strong>:<br />" + ErrorThrown.ErrorInfo.StackTrace
 
             'Send the eror via e-mail
-            SEMail.SendEmail(ToAddress, FromAddress, Subject, EmailMessage, MessagePriority, MessageFormat, ReboundServer)
+            If SEMail.SendEmail(ToAddress, FromAddress, Subject, EmailMessage, MessagePriority, MessageFormat, ReboundServer) = False Then Throw New Exception(SEMail.ClassError.ErrorInfo.Message)
 
             'Return success
             Return True
