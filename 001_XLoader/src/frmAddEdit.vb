@@ -40,7 +40,7 @@ Public Class frmAddEdit
             End If
 
 
-            Dim strDetails, strIP, strPass As String
+            Dim strDetails, strPass As String
             Dim ETVersion As Integer
             Dim strname, strT As String
 
@@ -142,7 +142,7 @@ Public Class frmAddEdit
                         Dim dbTable As DataTable
                         dbTable = dData.GetDataTable("select * from servers where name='" & FixString(strServer) & "'", xConn, DataClass.ConnectionType.SQLDB, 0)
                         If Not IsDBNull(dbTable.Rows(0).Item("NAME")) Then
-                            txtname.Text = UnFixString(CType(dbTable.Rows(0).Item("NAME"), String))
+                            txtname.Text = UnFixString(dbTable.Rows(0).Item("NAME"))
                         End If
                         If Not IsDBNull(dbTable.Rows(0).Item("IP")) Then
                             txtip.Text = dbTable.Rows(0).Item("IP")
@@ -154,7 +154,7 @@ Public Class frmAddEdit
                             txtport.Text = dbTable.Rows(0).Item("PORT")
                         End If
                         If Not IsDBNull(dbTable.Rows(0).Item("PASS")) Then
-                            txtpassword.Text = UnFixString(CType(dbTable.Rows(0).Item("PASS"), String))
+                            txtpassword.Text = UnFixString(dbTable.Rows(0).Item("PASS"))
                         End If
                         If Not IsDBNull(dbTable.Rows(0).Item("DETAILS")) Then
                             txtDetails.Text = UnFixString(dbTable.Rows(0).Item("DETAILS"))
