@@ -42,15 +42,15 @@ Public Class frmAddEdit
 
             Dim strDetails, strPass As String
             Dim ETVersion As Integer
-            Dim strname, strT As String
+            Dim strname, strType As String
 
 
             strname = Trim(txtname.Text)
-            strT = Trim(cbMod.Text)
+            strType = Trim(cbMod.Text)
             strDetails = Trim(txtDetails.Text)
             strPass = Trim(txtpassword.Text)
             strname = FixString(strname)
-            strT = FixString(cbMod.Text)
+            strType = FixString(cbMod.Text)
             strDetails = FixString(strDetails)
             strPass = FixString(strPass)
 
@@ -94,12 +94,12 @@ Public Class frmAddEdit
             If wintype = 1 Then
                 Select Case game
                     Case "ET"
-                        strSQL = "Insert into servers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strT) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
+                        strSQL = "Insert into servers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strType) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
                         Dim d As New DataClass
                         d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                     Case "WOLF"
-                        strSQL = "Insert into wservers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strT) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
+                        strSQL = "Insert into wservers (name, IP, Type, ETVersion, Port, pass, Details) values ('" & Trim(strname) & "', '" & Trim(txtip.Text) & "','" & Trim(strType) & "'," & ETVersion & ",'" & Trim(txtport.Text) & "','" & Trim(strPass) & "','" & Trim(strDetails) & "')"
                         Dim d As New DataClass
                         d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
@@ -107,12 +107,12 @@ Public Class frmAddEdit
             Else
                 Select Case game
                     Case "ET"
-                        strSQL = "update servers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strT) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
+                        strSQL = "update servers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strType) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
                         Dim d As New DataClass
                         d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
                     Case "WOLF"
-                        strSQL = "update wservers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strT) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
+                        strSQL = "update wservers  set name='" & Trim(strname) & "', ip='" & Trim(txtip.Text) & "', type='" & Trim(strType) & "', details='" & Trim(strDetails) & "', port='" & Trim(txtport.Text) & "', pass='" & Trim(strPass) & "', ETVersion=" & ETVersion & " where name='" & FixString(strServer) & "'"
                         Dim d As New DataClass
                         d.Execute(strSQL, xConn, DataClass.ConnectionType.SQLDB, CommandType.Text)
                         d = Nothing
