@@ -165,15 +165,12 @@ Public Class DataClass
             Dim OLEDB_Connection As OleDb.OleDbConnection
             Dim OLEDB_DataAdapter As New OleDb.OleDbDataAdapter
             Dim OLEDB_DataSet As New DataSet
-            Dim OLEDB_DataTable As New DataTable
             Dim ODBC_Connection As New Odbc.OdbcConnection
             Dim ODBC_DataAdapter As New Odbc.OdbcDataAdapter
             Dim ODBC_DataSet As New DataSet
-            Dim ODBC_DataTable As New DataTable
             Dim SQL_Connection As New SqlClient.SqlConnection
             Dim SQL_DataAdapter As New SqlClient.SqlDataAdapter
             Dim SQL_DataSet As New DataSet
-            Dim SQL_DataTable As New DataTable
             Select Case ConnectionType
                 Case Is = ConnectionType.OLEDB
                     OLEDB_Connection = New OleDb.OleDbConnection(ConnectionString)
@@ -214,15 +211,12 @@ Public Class DataClass
             Dim OLEDB_Connection As OleDb.OleDbConnection
             Dim OLEDB_DataAdapter As New OleDb.OleDbDataAdapter
             Dim OLEDB_DataSet As New DataSet
-            Dim OLEDB_DataTable As New DataTable
             Dim ODBC_Connection As New Odbc.OdbcConnection
             Dim ODBC_DataAdapter As New Odbc.OdbcDataAdapter
             Dim ODBC_DataSet As New DataSet
-            Dim ODBC_DataTable As New DataTable
             Dim SQL_Connection As New SqlClient.SqlConnection
             Dim SQL_DataAdapter As New SqlClient.SqlDataAdapter
             Dim SQL_DataSet As New DataSet
-            Dim SQL_DataTable As New DataTable
             Select Case ConnectionType
                 Case Is = ConnectionType.OLEDB
                     OLEDB_Connection = New OleDb.OleDbConnection(ConnectionString)
