@@ -65,7 +65,7 @@ Public Class ErrorReport
         Try
             'Open the filestream
             Dim FS As New System.IO.FileStream(Path, LogMode, LogAccess, LogSharing)
-            Dim SW As New StreamWriter(CType(FS, Stream))
+            Dim SW As New StreamWriter(FS)
 
             Try
                 'Write to the log
