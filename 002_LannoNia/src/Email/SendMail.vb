@@ -103,10 +103,6 @@ Public Class SendMail
     <Description("Send Email")> Public Function SendEmail(ByVal ToAddress As String, ByVal FromAddress As String, ByVal Subject As String, ByVal Message As String, ByVal MessagePriority As Web.Mail.MailPriority, ByVal MessageFormat As Web.Mail.MailFormat, ByVal ReboundServer As String) As Boolean
         Try
 
-            'Use the caller's message format
-            Dim MyMessageFormat As MailFormat
-            MyMessageFormat = MessageFormat
-
             'Create our mail message object and attempt to send the mail
             Dim MM As New Web.Mail.MailMessage
 
@@ -116,7 +112,7 @@ Public Class SendMail
             MM.Subject = Subject
             MM.Priority = MessagePriority
             MM.Body = Message
-            MM.BodyFormat = MyMessageFormat
+            MM.BodyFormat = MessageFormat
 
             'Set the smtp server and send the message
             Web.Mail.SmtpMail.SmtpServer = ReboundServer
@@ -142,10 +138,6 @@ Public Class SendMail
             'Define our variables
             Dim Counter As Integer
 
-            'Use the caller's message format
-            Dim MyMessageFormat As MailFormat
-            MyMessageFormat = MessageFormat
-
             'Create our mail message object and attempt to send the mail
             Dim MM As New Web.Mail.MailMessage
 
@@ -155,7 +147,7 @@ Public Class SendMail
             MM.Subject = Subject
             MM.Priority = MessagePriority
             MM.Body = Message
-            MM.BodyFormat = MyMessageFormat
+            MM.BodyFormat = MessageFormat
 
             'Add the attachments to the message
             For Counter = 0 To MessageAttachments.Length - 1
